@@ -74,7 +74,7 @@ Module M_FILEIO
             For lPos = 1 To Len(sBaseString)
                 If Mid(sBaseString, CInt(lPos), 1) = sFindString Then lCount = lCount + 1
             Next lPos
-        Else
+        ElseIf Len(sFindString) > 1 Then
             Do
                 lPos = InStr(CInt(lPos), sBaseString, sFindString, CompareMethod.Text)
                 If lPos = 0 Then Exit Do
