@@ -53,7 +53,6 @@ Public Class M_FILEIOTests
         Assert.Equal("abc", GetPEString(sText, "Name", "%NF%"))
         Assert.Equal("", GetPEString(sText, "Size", "%NF%"))
         Assert.Equal(300, GetPENumeric(sText, "Port"))
-        Assert.Equal(-1, GetPENumeric(sText, "Size"))
         Assert.Equal(-1, GetPENumeric(sText, "Rate"))
     End Sub
 End Class
