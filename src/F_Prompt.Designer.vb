@@ -36,6 +36,7 @@ Partial Class F_Prompt
         Me.txtPassword.Name = "txtPassword"
         Me.txtPassword.Size = New System.Drawing.Size(371, 20)
         Me.txtPassword.TabIndex = 0
+        Me.txtPassword.UseSystemPasswordChar = True
         '
         'lblPassword
         '

@@ -10,11 +10,12 @@ Module M_Main
 
     Sub ProcessXMLConfig()
         Dim DbProviderExists As Boolean = False
+        Dim reader As XmlTextReader = Nothing
         Try
             ' Only this fixed 32-bit v2.0 configuration file is checked.
             Dim sMachineConfig As String = "C:\Windows\Microsoft.NET\Framework\v2.0.50727\CONFIG\machine.config"
             If FileExists(sMachineConfig) Then
-                Dim reader As New XmlTextReader(sMachineConfig)
+                reader = New XmlTextReader(sMachineConfig)
                 ' Stops the reader resolving external DTDs or entities.
                 reader.XmlResolver = Nothing
                 ' Reading starts at DbProviderFactories but continues to the end of the document.
@@ -58,6 +59,8 @@ Module M_Main
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+        Finally
+            If reader IsNot Nothing Then reader.Close()
         End Try
     End Sub
 

@@ -34,7 +34,6 @@ Public Class M_MainTests
         Assert.Equal(expected, Invariants(Folder & "\machine.config"))
     End Sub
 
-    ' The reader is left open on these paths, so each case has a folder of its own.
     <Fact>
     Sub FileIsLeftAsItWasWithOneEntry()
         Dim sOne As String = Config(Entry("Pervasive.Data.SqlClient", "first"), Entry("System.Data.Odbc", "odbc"))
