@@ -180,11 +180,11 @@ Module M_FILEIO
     'Looks for sPE in sText and then returns it value
     'sPE: PE_name1: 300\r\nPE_name2::400\r\n
     '-----------------------------------------------------------------------------------
-    Function GetPENumeric(ByVal sFile As String, ByVal sField As String) As Integer
+    Function GetPENumeric(ByVal sText As String, ByVal sField As String) As Integer
         ' Returns -1 when the field is missing or not numeric, so a stored -1 looks the same. CInt
         ' rounds fractions, so "2.5" gives 2.
-        If IsNumeric(GetPE(sFile, sField)) Then
-            GetPENumeric = CInt(GetPE(sFile, sField))
+        If IsNumeric(GetPE(sText, sField)) Then
+            GetPENumeric = CInt(GetPE(sText, sField))
         Else
             GetPENumeric = -1
         End If
@@ -193,9 +193,9 @@ Module M_FILEIO
     'Looks for sPE in sText and then returns string
     'sPE: PE_name1: STRING\r\nPE_name2::STRING2\r\n
     '-----------------------------------------------------------------------------------
-    Function GetPEString(ByVal sFile As String, ByVal sField As String, ByVal sCondition As String) As String
+    Function GetPEString(ByVal sText As String, ByVal sField As String, ByVal sCondition As String) As String
         ' Returns "" when the value equals sCondition; passing "%NF%" turns not-found into "".
-        Return If(GetPE(sFile, sField) <> sCondition, GetPE(sFile, sField), "")
+        Return If(GetPE(sText, sField) <> sCondition, GetPE(sText, sField), "")
     End Function
 
     'Looks for sPE in sText and returns its value
