@@ -86,13 +86,13 @@ Module M_FILEIO
         Occurs = lCount
     End Function
 
-    'Splits sParam on Dilem into the array sParams
+    'Splits sParam on sDelim into the array sParams
     '-----------------------------------------------------------------------------------
-    Sub SplitToArray(ByVal sParam As String, ByVal Dilem As String, ByRef sParams() As String)
-        ' When Dilem is absent the result is a one-element array holding the whole input; an empty
+    Sub SplitToArray(ByVal sParam As String, ByVal sDelim As String, ByRef sParams() As String)
+        ' When sDelim is absent the result is a one-element array holding the whole input; an empty
         ' sParam gives one empty element.
-        If InStr(sParam, Dilem) <> 0 Then
-            sParams = Split(sParam, Dilem, -1, CompareMethod.Binary)
+        If InStr(sParam, sDelim) <> 0 Then
+            sParams = Split(sParam, sDelim, -1, CompareMethod.Binary)
         Else
             ReDim sParams(0)
             sParams(0) = sParam
