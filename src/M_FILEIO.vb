@@ -35,8 +35,6 @@ Module M_FILEIO
     '-----------------------------------------------------------------------------------
     Function File2String(ByVal sPath As String) As String
         Try
-            Dim sDummy As String
-            sDummy = "Opening file for read."
             File2String = IO.File.ReadAllText(sPath)
         Catch ex As Exception
             MsgBox("Error in FiletoString: " & ex.Message)
@@ -48,9 +46,7 @@ Module M_FILEIO
     'Appends string sTxt to the file at sPath
     '-----------------------------------------------------------------------------------
     Sub AppendString2File(ByVal sPath As String, ByVal sTxt As String)
-        Dim sDummy As String
         Try
-            sDummy = "Opening file for Append."
             ' The text is prefixed with vbCrLf so each append starts on a new line, so a new file
             ' begins with a blank line.
             IO.File.AppendAllText(sPath, vbCrLf & sTxt)
