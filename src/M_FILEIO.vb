@@ -109,15 +109,14 @@ Module M_FILEIO
 
     'copy sFile to sTargetFile.
     '-----------------------------------------------------------------------------------
-    Function Replace(ByVal sfile As String, ByVal sTargetFile As String)
+    Function Replace(ByVal sFile As String, ByVal sTargetFile As String) As Boolean
 
-        ' The return is an untyped Object holding a Boolean. If the copy fails after the delete,
-        ' sTargetFile is left absent and False is returned.
+        ' If the copy fails after the delete, sTargetFile is left absent and False is returned.
         Try
             If IO.File.Exists(sTargetFile) Then
                 IO.File.Delete(sTargetFile)
             End If
-            IO.File.Copy(sfile, sTargetFile, True)
+            IO.File.Copy(sFile, sTargetFile, True)
             Replace = True
         Catch ex As Exception
             Return False
