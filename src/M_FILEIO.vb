@@ -196,7 +196,7 @@ Module M_FILEIO
     'Looks for sPE in sText and returns its value
     '-----------------------------------------------------------------------------------
     Function GetPE(ByVal sText As String, ByVal sPE As String) As String
-        Dim lPos1(1) As Object
+        Dim lPos1(1) As Long
         Try
             ' The name match ignores case and needs "::" after it. The value runs to the next CRLF
             ' or the end, so in "A::300" & vbCrLf & "B::400", "a" gives "300" and "b" gives "400".
